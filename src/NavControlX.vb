@@ -648,7 +648,8 @@ Public Class NavControlX
                 ' interval.
                 If mTimer.Enabled And SecondaryDelay Then
                     System.Threading.Thread.Sleep(CType(ScrollSpeed, Integer))
-                ElseIf Not mTimer.Enabled And Not PrimaryDelay Then
+                ElseIf Not mTimer.Enabled And Not PrimaryDelay And Not FirstIteration Then
+                    ' A release seen already on the first pass still lets that pass move.
                     Exit Sub
                 End If
                 ' While PrimaryDelay is true only the first pass moves. Later passes just pump
