@@ -81,8 +81,8 @@ Public Class NavControlX
             ' keeps the previous count.
             If ObjectX IsNot Nothing Then
                 ' Matching is on the exact runtime type name, so a type derived from DataSet,
-                ' DataTable and the like falls to Case Else. Only DictionaryBase and
-                ' CollectionBase are accepted through inheritance.
+                ' DataTable and the like falls to Case Else, which accepts only arrays of any
+                ' element type, DictionaryBase and CollectionBase.
                 Select Case ObjectX.GetType().ToString
                     Case GetType(System.Data.DataSet).ToString
                         ' For a DataSet the records are its tables.
@@ -98,10 +98,10 @@ Public Class NavControlX
                         TotalRecords = DirectCast(ObjectX, Collection).Count
                     Case GetType(System.Collections.Generic.List(Of String)).ToString
                         TotalRecords = DirectCast(ObjectX, System.Collections.Generic.List(Of String)).Count
-                    Case GetType(System.Array).ToString
-                        TotalRecords = DirectCast(ObjectX, System.Array).GetLength(0)
                     Case Else
-                        If TypeOf ObjectX Is System.Collections.DictionaryBase Then
+                        If TypeOf ObjectX Is System.Array Then
+                            TotalRecords = DirectCast(ObjectX, System.Array).GetLength(0)
+                        ElseIf TypeOf ObjectX Is System.Collections.DictionaryBase Then
                             TotalRecords = DirectCast(ObjectX, System.Collections.DictionaryBase).Count
                         ElseIf TypeOf ObjectX Is System.Collections.CollectionBase Then
                             TotalRecords = DirectCast(ObjectX, System.Collections.CollectionBase).Count
