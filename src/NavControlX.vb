@@ -340,7 +340,7 @@ Public Class NavControlX
                     ' The count is stored before clamping so that LastIndex below already uses
                     ' the new value. Example: shrinking from 100 to 40 records, zero-based,
                     ' moves current index 75 to 39. The backing fields are written directly,
-                    ' so this path raises no TextBoxChange.
+                    ' so TextBoxChange is raised below to refresh the indicator.
                     mTotalRecords = number
                     If mCurrentIndex > Me.LastIndex Then
                         mCurrentIndex = Me.LastIndex
@@ -352,6 +352,7 @@ Public Class NavControlX
                     ElseIf Me.PreviousIndex <= FirstIndex Then
                         mPreviousIndex = FirstIndex
                     End If
+                    RaiseEvent TextBoxChange()
                     RaiseEvent TotalRecordsChange()
                 ElseIf mTotalRecords > 0 Then
                     If mTotalRecords <> number Then

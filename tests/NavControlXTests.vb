@@ -234,6 +234,7 @@ Public Class NavControlXTests
         Nav.TotalRecords = 40
         Assert.Equal(39, Nav.CurrentIndex)
         Assert.Equal(39, Nav.PreviousIndex)
+        Assert.Equal("40  of   40", Nav.RecordPointerTextBox.Text)
         Nav.TotalRecords = 50
         Assert.Equal("40  of   50", Nav.RecordPointerTextBox.Text)
         Assert.Equal(New IndexOutOfRangeException().Message, MessageShown(Sub() Nav.TotalRecords = 0))
