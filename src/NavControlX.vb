@@ -812,8 +812,8 @@ Public Class NavControlX
             TextBoxHeight = CByte((TotalControlHeight - TextBoxRelation) / 2 - 3)
 
             Me.Size = New Size(ControlWidth, TotalControlHeight)
-            Me.MinimumSize = New Size(ControlWidth, TotalControlHeight)
-            Me.MaximumSize = New Size(ControlWidth, TotalControlHeight)
+            MyBase.MinimumSize = New Size(ControlWidth, TotalControlHeight)
+            MyBase.MaximumSize = New Size(ControlWidth, TotalControlHeight)
 
             FirstRecordButton.Location = New Point(FirstControlPosition, ControlPadding)
             ' Buttons are square, with ControlHeight on each side.

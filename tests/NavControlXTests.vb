@@ -271,8 +271,8 @@ Public Class NavControlXTests
         Nav.BackgroundImage = New Bitmap(2, 2)
         Nav.Font = New Font("Arial", 20)
         Nav.AutoScroll = True
-        Assert.Equal(Size.Empty, Nav.MaximumSize)
-        Assert.Equal(Size.Empty, Nav.MinimumSize)
+        Assert.Equal(New Size(268, 32), Nav.MaximumSize)
+        Assert.Equal(New Size(268, 32), Nav.MinimumSize)
         Assert.False(Nav.AutoSize)
         Assert.Null(Nav.BackgroundImage)
         Assert.NotEqual(20.0F, Nav.Font.Size)
