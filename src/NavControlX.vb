@@ -630,10 +630,8 @@ Public Class NavControlX
     Private Sub HandleButtonDown(ByVal sender As Object, ByVal e As EventArgs) Handles FirstRecordButton.MouseDown, NextRecordButton.MouseDown, FastForwardButton.MouseDown, PreviousRecordButton.MouseDown, FastReverseButton.MouseDown, LastRecordButton.MouseDown
 
         Dim FirstIteration As Boolean
-        Const IterationTrue As Boolean = (1 = 1)
-        Const IterationFalse As Boolean = (1 <> 1)
         Try
-            FirstIteration = IterationTrue
+            FirstIteration = True
             ' A press that finds the timer already running keeps the current phase instead of
             ' restarting the delay. This covers a press re-entering through DoEvents.
             If Not (mTimer.Enabled) Then
@@ -717,7 +715,7 @@ Public Class NavControlX
                         End Select
                     End If
                 End If
-                FirstIteration = IterationFalse
+                FirstIteration = False
             Loop While mTimer.Enabled Or SecondaryDelay
         Catch ex As IndexOutOfRangeException
             MessageControl.ErrMsgX(ex, "", True)
