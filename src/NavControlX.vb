@@ -23,7 +23,7 @@ Public Class NavControlX
         ScrollSpeed = 50
         ' Each assignment goes through its setter. This one raises ControlSizeChange, so the
         ' Small layout is applied during construction.
-        ControlSize = 1
+        ControlSize = Small
     End Sub
 
 
