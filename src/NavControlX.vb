@@ -245,7 +245,7 @@ Public Class NavControlX
                 If TotalRecords <= 0 Then
                     Return 0
                 Else
-                    Return CInt(TotalRecords + (FirstIndex - 1))
+                    Return TotalRecords + (FirstIndex - 1)
                 End If
             Catch ex As IndexOutOfRangeException
                 MessageControl.ErrMsgX(ex, "", True)
@@ -562,7 +562,7 @@ Public Class NavControlX
             RemoveHandler mTimer.Tick, AddressOf HandlemTimerElapsed
             AddHandler mTimer.Tick, AddressOf HandlemTimerElapsed
             ' Ticks come every ScrollDelay ms in both phases.
-            mTimer.Interval = CType(Me.ScrollDelay, Integer)
+            mTimer.Interval = Me.ScrollDelay
             mTimer.Start()
         Catch ex As ApplicationException
             MessageControl.ErrMsgX(ex, "", True)
@@ -646,7 +646,7 @@ Public Class NavControlX
                 ' In the repeat phase this sleep sets the pace of the steps, not the timer
                 ' interval.
                 If mTimer.Enabled And SecondaryDelay Then
-                    System.Threading.Thread.Sleep(CType(ScrollSpeed, Integer))
+                    System.Threading.Thread.Sleep(ScrollSpeed)
                 ElseIf Not mTimer.Enabled And Not PrimaryDelay And Not FirstIteration Then
                     ' A release seen already on the first pass still lets that pass move.
                     Exit Sub
