@@ -529,9 +529,9 @@ Public Class NavControlX
         Get
             Return mPrimaryDelay
         End Get
-        Set(ByVal No As Boolean)
+        Set(ByVal value As Boolean)
             Try
-                mPrimaryDelay = No
+                mPrimaryDelay = value
             Catch ex As ApplicationException
                 MessageControl.ErrMsgX(ex, "", True)
             End Try
@@ -544,9 +544,9 @@ Public Class NavControlX
         Get
             Return mSecondaryDelay
         End Get
-        Set(ByVal No As Boolean)
+        Set(ByVal value As Boolean)
             Try
-                mSecondaryDelay = No
+                mSecondaryDelay = value
             Catch ex As ApplicationException
                 MessageControl.ErrMsgX(ex, "", True)
             End Try
@@ -749,13 +749,13 @@ Public Class NavControlX
         Dim TotalControlHeight As Byte
         Dim TextBoxWidth As Byte
         Dim TextBoxHeight As Byte
-        Dim NavButtonOriginalWidth As Byte
-        Dim NavButtonDoubleWidth As Byte
+        Dim NavButtonHeight As Byte
+        Dim FastButtonWidth As Byte
         Dim TextBoxRelation As Byte
         Const ControlVerticalOffset As Byte = 9
 
         Try
-            Const SubC As Double = 1.6
+            Const FastButtonWidthFactor As Double = 1.6
 
             'Update here original control design then adjust, add or remove control constants, variables & code
 
@@ -788,22 +788,22 @@ Public Class NavControlX
                     Throw New ApplicationException("SetControlSize : Invalid control size parameter.")
             End Select
             FirstControlPosition = ControlMargin
-            NavButtonOriginalWidth = ControlHeight
+            NavButtonHeight = ControlHeight
             ' Fast buttons are 1.6 times as wide, rounded: 40 gives 64, 32 gives 51, and 23
             ' gives 37 (36.8 rounded).
-            NavButtonDoubleWidth = CByte(ControlHeight * SubC)
+            FastButtonWidth = CByte(ControlHeight * FastButtonWidthFactor)
             NextControlPosition = CByte(FirstControlPosition + ControlHeight + ControlMargin)
             FastForwardControlPosition = CByte(NextControlPosition + ControlHeight + ControlMargin)
             ' These positions are Byte, so the text box start must stay at or below 255, or an
             ' OverflowException aborts the layout. Large reaches 156.
-            TextBoxPosition = CByte(FastForwardControlPosition + NavButtonDoubleWidth + ControlMargin)
+            TextBoxPosition = CByte(FastForwardControlPosition + FastButtonWidth + ControlMargin)
             FastReverseControlPosition = CUShort(TextBoxPosition + TextBoxWidth + ControlMargin)
-            PreviousControlPosition = CUShort(FastReverseControlPosition + NavButtonDoubleWidth + ControlMargin)
+            PreviousControlPosition = CUShort(FastReverseControlPosition + FastButtonWidth + ControlMargin)
             LastControlPosition = CUShort(PreviousControlPosition + ControlHeight + ControlMargin)
 
             'Final adjustments and define control
             ControlWidth = CUShort(LastControlPosition + ControlHeight + ControlMargin + 4)
-            TotalControlHeight = CByte(NavButtonOriginalWidth + ControlVerticalOffset)
+            TotalControlHeight = CByte(NavButtonHeight + ControlVerticalOffset)
             ' From here TextBoxHeight holds the text box's top offset, not its height;
             ' TextBoxRelation is the height. For Large, (49 − 25) / 2 − 3 = 9. Medium gives
             ' 7.5, which CByte rounds to 8.
@@ -815,21 +815,21 @@ Public Class NavControlX
 
             FirstRecordButton.Location = New Point(FirstControlPosition, ControlPadding)
             ' Buttons are square, with ControlHeight on each side.
-            FirstRecordButton.Size = New Size(ControlHeight, NavButtonOriginalWidth)
+            FirstRecordButton.Size = New Size(ControlHeight, NavButtonHeight)
             NextRecordButton.Location = New Point(NextControlPosition, ControlPadding)
-            NextRecordButton.Size = New Size(ControlHeight, NavButtonOriginalWidth)
+            NextRecordButton.Size = New Size(ControlHeight, NavButtonHeight)
             FastForwardButton.Location = New Point(FastForwardControlPosition, ControlPadding)
-            FastForwardButton.Size = New Size(NavButtonDoubleWidth, NavButtonOriginalWidth)
+            FastForwardButton.Size = New Size(FastButtonWidth, NavButtonHeight)
             RecordPointerTextBox.ReadOnly = False
             RecordPointerTextBox.Location = New Point(TextBoxPosition, TextBoxHeight)
             RecordPointerTextBox.Size = New Size(TextBoxWidth, TextBoxRelation)
             RecordPointerTextBox.ReadOnly = True
             FastReverseButton.Location = New Point(FastReverseControlPosition, ControlPadding)
-            FastReverseButton.Size = New Size(NavButtonDoubleWidth, NavButtonOriginalWidth)
+            FastReverseButton.Size = New Size(FastButtonWidth, NavButtonHeight)
             PreviousRecordButton.Location = New Point(PreviousControlPosition, ControlPadding)
-            PreviousRecordButton.Size = New Size(ControlHeight, NavButtonOriginalWidth)
+            PreviousRecordButton.Size = New Size(ControlHeight, NavButtonHeight)
             LastRecordButton.Location = New Point(LastControlPosition, ControlPadding)
-            LastRecordButton.Size = New Size(ControlHeight, NavButtonOriginalWidth)
+            LastRecordButton.Size = New Size(ControlHeight, NavButtonHeight)
 
         Catch ex As IndexOutOfRangeException
             MessageControl.ErrMsgX(ex, "", True)
